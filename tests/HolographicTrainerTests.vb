@@ -33,4 +33,21 @@ Public Class HolographicTrainerTests
         Assert.Equal(0.0, trainer.CalculateCaloriesBurned())
     End Sub
 
+    <Fact>
+    Public Sub PredictFatigueLevel()
+        Dim trainer As New HolographicTrainer()
+        Assert.Equal("Low", trainer.PredictFatigueLevel(70, TimeSpan.FromMinutes(10)))
+        Assert.Equal("Moderate", trainer.PredictFatigueLevel(120, TimeSpan.FromMinutes(30)))
+        Assert.Equal("High", trainer.PredictFatigueLevel(160, TimeSpan.FromMinutes(60)))
+    End Sub
+
+    <Fact>
+    Public Sub EstimateRecoveryTime()
+        Dim trainer As New HolographicTrainer()
+        Dim level = trainer.PredictFatigueLevel(160, TimeSpan.FromMinutes(60))
+        Assert.Equal(TimeSpan.FromMinutes(37.5), trainer.EstimateRecoveryTime(5, level))
+        Assert.Equal(TimeSpan.FromMinutes(12.5), trainer.EstimateRecoveryTime(5, "low"))
+        Assert.Equal(TimeSpan.FromMinutes(25), trainer.EstimateRecoveryTime(5, "unknown"))
+    End Sub
+
 End Class

@@ -224,6 +224,13 @@ Public Class HolographicTrainer
         ' Predict user fatigue level based on heart rate and activity duration
         Dim level As String
         Dim fatigueScore = (heartRate / 100.0) + (duration.TotalMinutes / 10.0)
+        If fatigueScore >= 6 Then
+            level = "High"
+        ElseIf fatigueScore >= 3 Then
+            level = "Moderate"
+        Else
+            level = "Low"
+        End If
         Console.WriteLine($"Predicted Fatigue Level: {level}")
         Return level
     End Function
@@ -437,6 +444,16 @@ Public Class HolographicTrainer
         ' Simulate recovery time calculation
         Dim intensityMinutes = intensity * 5 ' Simulate intensity in minutes
         Dim recoveryRate As Double
+        Select Case fatigueLevel.ToLower()
+            Case "low"
+                recoveryRate = 0.5
+            Case "moderate"
+                recoveryRate = 1.0
+            Case "high"
+                recoveryRate = 1.5
+            Case Else
+                recoveryRate = 1.0
+        End Select
         Dim recoveryTime = TimeSpan.FromMinutes(intensityMinutes * recoveryRate)
         Console.WriteLine($"Estimated Recovery Time: {recoveryTime.TotalMinutes:F2} minutes")
         Dim result As Object = recoveryTime
