@@ -12,7 +12,7 @@ Friend NotInheritable Class StringHasher
             For c = 0 To text.Length - 1
                 ' Xor before multiply gives FNV-1a; each UTF-16 code unit is hashed, not bytes.
                 value = value Xor AscW(text(c))
-                value *= 16777619UI
+                value = CUInt((CULng(value) * MULTIPLIER) And &HFFFFFFFFUL)
             Next c
         End If
         Return value

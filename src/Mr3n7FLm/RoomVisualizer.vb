@@ -246,6 +246,7 @@ Public Class RoomVisualizer
         Dim collisionDetected As Boolean
 
         ' Simulate checking for collisions between furniture items
+        distance = CalculateDistance(item1Pos, item2Pos)
         collisionDetected = distance <= 2 * radius
         Console.WriteLine($"Collision detected? {collisionDetected}")
         Return collisionDetected
@@ -256,10 +257,10 @@ Public Class RoomVisualizer
         ' Simulate optimizing furniture placement to minimize collisions
         Console.WriteLine($"Optimizing placement for {itemName}...")
 
-        Dim currentPos As Point3D = Nothing
+        Dim currentPos As Point3D = New Point3D(0, 0, 0)
         Dim itemIndex As Integer = 0
         While itemIndex < 100
-            Dim newPos As Point3D
+            Dim newPos As Point3D = New Point3D(itemIndex * radius, itemIndex * radius, 0)
             ' Check if the new position collides with existing furniture
             If Not CheckCollision(newPos, currentPos, radius) Then
                 currentPos = newPos ' Update the position if no collision is detected
@@ -292,7 +293,7 @@ Public Class RoomVisualizer
                 Dim brush As New SolidBrush(fillColor)
 
                 ' Draw colored circles or rectangles to represent different activity levels
-                Dim rectangle As New Rectangle(New Point(kvp.Key.GetHashCode() Mod 800, kvp.Key.GetHashCode() Mod 600), New Size(50, 50))
+                Dim rectangle As New Rectangle(New Point(CInt(Hashing.StringHasher.ComputeHash(kvp.Key) Mod 800), CInt(Hashing.StringHasher.ComputeHash(kvp.Key) Mod 600)), New Size(50, 50))
                 g.FillRectangle(brush, rectangle)
             Next
         End Using
