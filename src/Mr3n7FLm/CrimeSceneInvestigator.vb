@@ -63,6 +63,29 @@ Public Class CrimeSceneInvestigator
 
     End Sub
 
+    ' Add a suspect with their details
+    Public Sub AddSuspect(name As String, details As String)
+
+        record.g(name) = details
+
+    End Sub
+
+    ' Collect an evidence item at its location and store its classification
+    Public Sub CollectEvidence(evidence As String, location As Point3D)
+
+        collectedEvidence.Add(evidence)
+        evidenceLocations.Add(location)
+        record.p(evidence) = ClassifyEvidence(evidence)
+
+    End Sub
+
+    ' Log the timestamp of an event
+    Public Sub LogEvent(timestamp As DateTime)
+
+        record.r.Add(timestamp)
+
+    End Sub
+
     ' Internal function to classify evidence based on keywords
     Private Function ClassifyEvidence(text As String) As String
 
