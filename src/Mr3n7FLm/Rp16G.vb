@@ -156,6 +156,7 @@ Public Class Rp16G
     End Function
 
     Public Function GetCachedObjectsCount() As Integer
+        Me.cachedObjectsCount = Me.translationCache.Count
         GetCachedObjectsCount = Me.cachedObjectsCount
     End Function
 
@@ -248,7 +249,7 @@ Public Class Rp16G
         End If
 
         Try
-            Dim serializedData As Object = New Object
+            Dim serializedData As Object = JsonConvert.SerializeObject(translationCache)
             File.WriteAllText(filePath, serializedData)
             Console.WriteLine($"Translations exported to {filePath}")
         Catch ex As Exception
@@ -264,7 +265,7 @@ Public Class Rp16G
 
         Try
             Dim data = File.ReadAllText(filePath)
-            Dim deserializedData As Object = New Object
+            Dim deserializedData As Object = JsonConvert.DeserializeObject(Of Dictionary(Of String, String))(data)
             For Each item In deserializedData
                 If Not translationCache.ContainsKey(item.Key) Then
                     translationCache.Add(item.Key, item.Value)
@@ -451,7 +452,7 @@ Public Class Rp16G
         End If
 
         Try
-            Using archive As New Object
+            Using archive As New ZipArchive(File.Create(archivePath), ZipArchiveMode.Create)
                 Dim tempFilePath As String = Path.GetTempFileName()
                 ExportTranslations(tempFilePath)
                 archive.CreateEntryFromFile(tempFilePath, "translations.json")
@@ -515,6 +516,7 @@ Public Class Rp16G
         Dim tasks As New List(Of Task)
 
         For i As Integer = 1 To workerCount
+            Dim workerNumber = i
             tasks.Add(Task.Run(Sub()
                                    While taskQueue.Count > 0
                                        Dim currentTask As String = ""
@@ -531,7 +533,7 @@ Public Class Rp16G
                                        ' empty input names are dequeued but skipped.
                                        If Not String.IsNullOrEmpty(currentTask) Then
                                            Dim translation = TranslateObjectName(currentTask)
-                                           Console.WriteLine($"Worker {i} translated '{currentTask}' to '{translation}'")
+                                           Console.WriteLine($"Worker {workerNumber} translated '{currentTask}' to '{translation}'")
                                        End If
                                    End While
                                End Sub))
