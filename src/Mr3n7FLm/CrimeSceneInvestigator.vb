@@ -405,7 +405,9 @@ Public Class CrimeSceneInvestigator
     Private Sub ExpandCluster(point As Point3D, neighbors As List(Of Point3D), allPoints As List(Of Point3D), visited As HashSet(Of Point3D), cluster As List(Of Point3D), eps As Double, minPts As Integer)
 
         cluster.Add(point)
-        For i As Integer = 0 To neighbors.Count - 1
+        ' While re-reads neighbors.Count, so the neighbors added below are visited too.
+        Dim i As Integer = 0
+        While i < neighbors.Count
             Dim neighbor As Point3D = neighbors(i)
             If Not visited.Contains(neighbor) Then
                 visited.Add(neighbor)
@@ -417,7 +419,8 @@ Public Class CrimeSceneInvestigator
             If Not cluster.Contains(neighbor) Then
                 cluster.Add(neighbor)
             End If
-        Next
+            i += 1
+        End While
 
     End Sub
 
