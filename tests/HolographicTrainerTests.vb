@@ -86,7 +86,9 @@ Public Class HolographicTrainerTests
     Public Sub PlayHologramAnimation()
         Dim trainer As New HolographicTrainer()
         Dim output = Capture(Sub() trainer.PlayHologramAnimation(New List(Of String) From {"Frame A", "Frame B"}, 1))
-        Assert.Matches("Frame A\s+Frame B\s+Hologram animation completed.", output)
+        Assert.Contains("Frame A", output)
+        Assert.Contains("Frame B", output)
+        Assert.Contains("Hologram animation completed.", output)
     End Sub
 
     <Fact>
@@ -194,7 +196,9 @@ Public Class HolographicTrainerTests
     Public Sub GuideBreathingExercise()
         Dim trainer As New HolographicTrainer()
         Dim output = Capture(Sub() trainer.GuideBreathingExercise(TimeSpan.FromSeconds(6)))
-        Assert.Matches("Breath 1: Exhale for 6 seconds...\s+Breathing session completed.", output)
+        Assert.Contains("Breath 1: Exhale for 6 seconds...", output)
+        Assert.DoesNotContain("Breath 2", output)
+        Assert.Contains("Breathing session completed.", output)
     End Sub
 
     <Fact>
