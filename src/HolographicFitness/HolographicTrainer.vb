@@ -377,9 +377,10 @@ Public Class HolographicTrainer
                 TryCast(aesAlgorithm, Aes).Key = keyBytes
                 TryCast(aesAlgorithm, Aes).IV = keyBytes
 
-                Dim decryptor = TryCast(aesAlgorithm, Aes).CreateDecryptor()
-                decrypted = decryptor.TransformFinalBlock(data, 0, data.Length)
-                Return TryCast(decrypted, Byte())
+                Using decryptor = TryCast(aesAlgorithm, Aes).CreateDecryptor()
+                    decrypted = decryptor.TransformFinalBlock(data, 0, data.Length)
+                    Return TryCast(decrypted, Byte())
+                End Using
             End If
         Finally
             If TryCast(aesAlgorithm, Aes) IsNot Nothing Then

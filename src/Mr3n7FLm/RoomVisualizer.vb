@@ -224,12 +224,13 @@ Public Class RoomVisualizer
 
         ' Simulate exporting an image of the room visualization
         Try
-            Dim room As Image = New Bitmap(800, 600) ' Simulate a 2D image
-            Using g As Graphics = Graphics.FromImage(TryCast(room, Bitmap))
-                g.Clear(Color.White)
-                g.DrawString("NORVANIX Room Visualization", New Font("Arial", 16), Brushes.Black, New PointF(10, 10))
+            Using room As Image = New Bitmap(800, 600) ' Simulate a 2D image
+                Using g As Graphics = Graphics.FromImage(TryCast(room, Bitmap)), titleFont As New Font("Arial", 16)
+                    g.Clear(Color.White)
+                    g.DrawString("NORVANIX Room Visualization", titleFont, Brushes.Black, New PointF(10, 10))
+                End Using
+                TryCast(room, Bitmap).Save(imagePath)
             End Using
-            TryCast(room, Bitmap).Save(imagePath)
             Console.WriteLine("Room image exported successfully.")
             ' Any exception while drawing or saving is reported and turned into a False result
             ' instead of propagating.
@@ -290,11 +291,12 @@ Public Class RoomVisualizer
                 ' Red rises as blue falls, so low activity draws blue and the peak draws pure red.
                 ' Alpha stays at 255.
                 Dim fillColor = Color.FromArgb(255, intensity, 0, 255 - intensity)
-                Dim brush As New SolidBrush(fillColor)
+                Using brush As New SolidBrush(fillColor)
 
-                ' Draw colored circles or rectangles to represent different activity levels
-                Dim rectangle As New Rectangle(New Point(CInt(Hashing.StringHasher.ComputeHash(kvp.Key) Mod 800), CInt(Hashing.StringHasher.ComputeHash(kvp.Key) Mod 600)), New Size(50, 50))
-                g.FillRectangle(brush, rectangle)
+                    ' Draw colored circles or rectangles to represent different activity levels
+                    Dim rectangle As New Rectangle(New Point(CInt(Hashing.StringHasher.ComputeHash(kvp.Key) Mod 800), CInt(Hashing.StringHasher.ComputeHash(kvp.Key) Mod 600)), New Size(50, 50))
+                    g.FillRectangle(brush, rectangle)
+                End Using
             Next
         End Using
         Return TryCast(heatmap, Bitmap)
@@ -464,7 +466,9 @@ Public Class RoomVisualizer
             ' The brush rectangle equals the filled area, so the gradient spans the whole control
             ' at the given angle.
             gradientBrush = New LinearGradientBrush(New Rectangle(0, 0, wallControl.Width, wallControl.Height), startColor, endColor, gradientAngle)
-            g.FillRectangle(TryCast(gradientBrush, LinearGradientBrush), New Rectangle(0, 0, wallControl.Width, wallControl.Height))
+            Using gradientBrush
+                g.FillRectangle(TryCast(gradientBrush, LinearGradientBrush), New Rectangle(0, 0, wallControl.Width, wallControl.Height))
+            End Using
         End Using
         wallControl.BackgroundImage = TryCast(gradientBitmap, Bitmap)
         ' With Stretch, the image is rescaled if the control is resized later; it is not redrawn.

@@ -235,12 +235,13 @@ Public Class Rp16G
 
     Public Function GenerateUniqueKey(objectName As String) As String
         If String.IsNullOrWhiteSpace(objectName) Then Throw New ArgumentException("Object name cannot be null or empty.")
-        Dim hasher As HashAlgorithm = SHA256.Create()
-        Dim bytes = Encoding.UTF8.GetBytes(objectName)
-        Dim hashBytes = hasher.ComputeHash(bytes)
-        ' SHA-256 gives 32 bytes, which is 44 Base64 characters. The first 12 are kept (72 bits).
-        ' The same name always yields the same key.
-        GenerateUniqueKey = Convert.ToBase64String(hashBytes).Substring(0, 12)
+        Using hasher As HashAlgorithm = SHA256.Create()
+            Dim bytes = Encoding.UTF8.GetBytes(objectName)
+            Dim hashBytes = hasher.ComputeHash(bytes)
+            ' SHA-256 gives 32 bytes, which is 44 Base64 characters. The first 12 are kept (72 bits).
+            ' The same name always yields the same key.
+            GenerateUniqueKey = Convert.ToBase64String(hashBytes).Substring(0, 12)
+        End Using
     End Function
 
     Public Sub ExportTranslations(filePath As String)
