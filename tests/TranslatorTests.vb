@@ -150,7 +150,6 @@ Public Class TranslatorTests
 
     <Fact>
     Public Sub EnableRealTimeTranslationUpdates()
-        ' The timer cannot be stopped, so it ticks once a second for the rest of the run.
         Dim translator = NewTranslator()
         translator.ClearCache()
         translator.EnableRealTimeTranslationUpdates(1000)
@@ -159,6 +158,7 @@ Public Class TranslatorTests
             Threading.Thread.Sleep(50)
         End While
         Assert.Equal(100, translator.GetCachedObjectsCount())
+        translator.ResetTranslator()
     End Sub
 
     <Fact>

@@ -30,6 +30,7 @@ Public Class Rp16G
     Private cachedObjectsCount As Integer = 0
     Private initialized As Boolean = False
     Private currentLanguage As String = "French"
+    Private updateTimer As System.Timers.Timer
 
     Public Sub InitializeTranslator()
         If Not initialized Then
@@ -118,7 +119,8 @@ Public Class Rp16G
 
     Public Sub ResetTranslator()
         ' The cache is cleared too, so custom translations are lost. The next InitializeTranslator
-        ' restores only Object1..Object100.
+        ' restores only Object1..Object100. Real-time updates stop.
+        If updateTimer IsNot Nothing Then updateTimer.Dispose()
         ClearCache()
         errorLog.Clear()
         initialized = False
@@ -349,8 +351,10 @@ Public Class Rp16G
         End If
 
         ' The interval is in milliseconds. With AutoReset the handler repeats, and it runs on a
-        ' thread-pool thread.
+        ' thread-pool thread. A new call replaces the previous timer.
+        If updateTimer IsNot Nothing Then updateTimer.Dispose()
         Dim timer As New System.Timers.Timer(interval)
+        updateTimer = timer
         AddHandler timer.Elapsed, AddressOf UpdateTranslationsPeriodically
         timer.AutoReset = True
         timer.Enabled = True
