@@ -139,6 +139,9 @@ Public Class TranslatorTests
         Assert.Contains("Translated 'Button' to 'Bouton'", output)
         translator.BulkTranslate({})
         Assert.Contains("No object names provided for bulk translation.", Capture(AddressOf translator.PrintErrorLog))
+        ' Parallel misses each log an error, and none is lost.
+        Capture(Sub() translator.BulkTranslate(Enumerable.Range(1, 20000).Select(Function(n) $"Widget{n}")))
+        Assert.Equal(20000, Regex.Matches(Capture(AddressOf translator.PrintErrorLog), "No translation found for object: Widget").Count)
     End Sub
 
     <Fact>

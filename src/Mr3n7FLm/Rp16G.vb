@@ -90,7 +90,9 @@ Public Class Rp16G
     End Sub
 
     Private Sub LogError(message As String)
-        errorLog.Add($"{DateTime.Now}: {message}")
+        SyncLock errorLog
+            errorLog.Add($"{DateTime.Now}: {message}")
+        End SyncLock
         Console.WriteLine($"Error logged: {message}")
     End Sub
 
