@@ -161,6 +161,15 @@ Public Class TranslatorTests
             Threading.Thread.Sleep(50)
         End While
         Assert.Equal(100, translator.GetCachedObjectsCount())
+        ' The caller changes the cache while the timer refills it on another thread.
+        translator.EnableRealTimeTranslationUpdates(1)
+        Capture(Sub()
+                    For round = 1 To 100000
+                        translator.ClearCache()
+                        translator.AddCustomTranslation("Greeting", "Salut")
+                        Assert.Equal("Salut", translator.TranslateObjectName("Greeting"))
+                    Next
+                End Sub)
         translator.ResetTranslator()
     End Sub
 

@@ -49,15 +49,17 @@ Public Class Rp16G
     End Sub
 
     Private Sub LoadTranslationsIntoCache()
-        For i As Integer = 1 To 100
-            Dim key = $"Object{i}"
-            Dim value = $"Objet{i}"
-            ' Only adds missing keys, so custom values for Object1..Object100 survive the reload,
-            ' including when the timer calls this.
-            If Not translationCache.ContainsKey(key) Then
-                translationCache.Add(key, value)
-            End If
-        Next
+        SyncLock translationCache
+            For i As Integer = 1 To 100
+                Dim key = $"Object{i}"
+                Dim value = $"Objet{i}"
+                ' Only adds missing keys, so custom values for Object1..Object100 survive the reload,
+                ' including when the timer calls this.
+                If Not translationCache.ContainsKey(key) Then
+                    translationCache.Add(key, value)
+                End If
+            Next
+        End SyncLock
         Console.WriteLine("Translations loaded into cache.")
     End Sub
 
@@ -85,7 +87,9 @@ Public Class Rp16G
     End Sub
 
     Public Sub ClearCache()
-        translationCache.Clear()
+        SyncLock translationCache
+            translationCache.Clear()
+        End SyncLock
         Console.WriteLine("Translation cache cleared.")
     End Sub
 
@@ -137,9 +141,11 @@ Public Class Rp16G
 
         ' The cache is checked before the control-type table, so a custom entry such as "Button"
         ' overrides the built-in one.
-        If translationCache.ContainsKey(objectName) Then
-            Return translationCache(objectName)
-        End If
+        SyncLock translationCache
+            If translationCache.ContainsKey(objectName) Then
+                Return translationCache(objectName)
+            End If
+        End SyncLock
 
         If controlTypeTranslations.ContainsKey(objectName) Then
             Return controlTypeTranslations(objectName)
@@ -171,30 +177,36 @@ Public Class Rp16G
         End If
 
         ' Overwrites an existing key, because Add would throw on a duplicate.
-        If translationCache.ContainsKey(key) Then
-            translationCache(key) = value
-        Else
-            translationCache.Add(key, value)
-        End If
+        SyncLock translationCache
+            If translationCache.ContainsKey(key) Then
+                translationCache(key) = value
+            Else
+                translationCache.Add(key, value)
+            End If
+        End SyncLock
         Console.WriteLine($"Custom translation added: {key} -> {value}")
         Return True
     End Function
 
     Public Function RemoveTranslation(key As String) As Boolean
         ' A null key makes ContainsKey throw ArgumentNullException.
-        If translationCache.ContainsKey(key) Then
-            translationCache.Remove(key)
-            Console.WriteLine($"Translation removed for key: {key}")
-            Return True
-        Else
-            LogError($"Key not found in translation cache: {key}")
-            Return False
-        End If
+        SyncLock translationCache
+            If translationCache.ContainsKey(key) Then
+                translationCache.Remove(key)
+                Console.WriteLine($"Translation removed for key: {key}")
+                Return True
+            Else
+                LogError($"Key not found in translation cache: {key}")
+                Return False
+            End If
+        End SyncLock
     End Function
 
     Public Function GetObjectCache() As Dictionary(Of String, String)
         ' Returns a copy, so changes the caller makes to it do not reach the cache.
-        Return New Dictionary(Of String, String)(Me.translationCache)
+        SyncLock translationCache
+            Return New Dictionary(Of String, String)(Me.translationCache)
+        End SyncLock
     End Function
 
     Public Function ValidateTranslationKey(key As String) As Boolean
@@ -203,12 +215,14 @@ Public Class Rp16G
             Return False
         End If
 
-        Dim isValid As Boolean = translationCache.ContainsKey(key) OrElse controlTypeTranslations.ContainsKey(key)
-        If Not isValid Then
-            LogError($"Validation failed: Key '{key}' not found.")
-        End If
+        SyncLock translationCache
+            Dim isValid As Boolean = translationCache.ContainsKey(key) OrElse controlTypeTranslations.ContainsKey(key)
+            If Not isValid Then
+                LogError($"Validation failed: Key '{key}' not found.")
+            End If
 
-        Return isValid
+            Return isValid
+        End SyncLock
     End Function
 
     Private Sub AdvancedProcessing1()
@@ -254,9 +268,11 @@ Public Class Rp16G
         End If
 
         Try
-            Dim serializedData As Object = JsonConvert.SerializeObject(translationCache)
-            File.WriteAllText(filePath, serializedData)
-            Console.WriteLine($"Translations exported to {filePath}")
+            SyncLock translationCache
+                Dim serializedData As Object = JsonConvert.SerializeObject(translationCache)
+                File.WriteAllText(filePath, serializedData)
+                Console.WriteLine($"Translations exported to {filePath}")
+            End SyncLock
         Catch ex As Exception
             LogError($"Failed to export translations: {ex.Message}")
         End Try
@@ -271,13 +287,15 @@ Public Class Rp16G
         Try
             Dim data = File.ReadAllText(filePath)
             Dim deserializedData As Object = JsonConvert.DeserializeObject(Of Dictionary(Of String, String))(data)
-            For Each item In deserializedData
-                If Not translationCache.ContainsKey(item.Key) Then
-                    translationCache.Add(item.Key, item.Value)
-                Else
-                    translationCache(item.Key) = item.Value
-                End If
-            Next
+            SyncLock translationCache
+                For Each item In deserializedData
+                    If Not translationCache.ContainsKey(item.Key) Then
+                        translationCache.Add(item.Key, item.Value)
+                    Else
+                        translationCache(item.Key) = item.Value
+                    End If
+                Next
+            End SyncLock
             Console.WriteLine($"Translations imported from {filePath}")
             Return True
         Catch ex As Exception
@@ -381,20 +399,22 @@ Public Class Rp16G
     End Function
 
     Public Sub OptimizeTranslationCache()
-        If translationCache.Count <= maxCacheSize Then
-            Console.WriteLine("Cache optimization not required.")
-            Return
-        End If
+        SyncLock translationCache
+            If translationCache.Count <= maxCacheSize Then
+                Console.WriteLine("Cache optimization not required.")
+                Return
+            End If
 
-        ' Keeps maxCacheSize entries in random order (a fresh Guid per entry). Which keys survive
-        ' is chance, not usage.
-        Dim newCache = translationCache.OrderBy(Function(kv) Guid.NewGuid()).Take(maxCacheSize).ToDictionary(Function(kv) kv.Key, Function(kv) kv.Value)
-        translationCache.Clear()
-        ' Refills the same instance rather than replacing it, so the field keeps pointing at one
-        ' dictionary.
-        For Each kvp In newCache
-            translationCache.Add(kvp.Key, kvp.Value)
-        Next
+            ' Keeps maxCacheSize entries in random order (a fresh Guid per entry). Which keys survive
+            ' is chance, not usage.
+            Dim newCache = translationCache.OrderBy(Function(kv) Guid.NewGuid()).Take(maxCacheSize).ToDictionary(Function(kv) kv.Key, Function(kv) kv.Value)
+            translationCache.Clear()
+            ' Refills the same instance rather than replacing it, so the field keeps pointing at one
+            ' dictionary.
+            For Each kvp In newCache
+                translationCache.Add(kvp.Key, kvp.Value)
+            Next
+        End SyncLock
 
         Console.WriteLine("Translation cache optimized.")
     End Sub
@@ -406,9 +426,11 @@ Public Class Rp16G
 
         ' Only the cache is checked, so control-type names like "Button" are listed even though
         ' TranslateObjectName translates them.
-        Dim untranslatedObjects = objectNames.Where(Function(name) Not translationCache.ContainsKey(name)).ToList()
-        Console.WriteLine($"Found {untranslatedObjects.Count} untranslated objects.")
-        Return untranslatedObjects
+        SyncLock translationCache
+            Dim untranslatedObjects = objectNames.Where(Function(name) Not translationCache.ContainsKey(name)).ToList()
+            Console.WriteLine($"Found {untranslatedObjects.Count} untranslated objects.")
+            Return untranslatedObjects
+        End SyncLock
     End Function
 
     Public Sub RunStressTest(iterations As Integer)
@@ -440,7 +462,10 @@ Public Class Rp16G
         ' value unless the pattern is anchored.
         Dim regex As New Regex(pattern)
         ' Tests values, not keys. An empty cache returns True.
-        Dim invalidTranslations = translationCache.Where(Function(kv) Not regex.IsMatch(kv.Value)).ToList()
+        Dim invalidTranslations As List(Of KeyValuePair(Of String, String))
+        SyncLock translationCache
+            invalidTranslations = translationCache.Where(Function(kv) Not regex.IsMatch(kv.Value)).ToList()
+        End SyncLock
         If invalidTranslations.Any() Then
             Console.WriteLine($"Found {invalidTranslations.Count} invalid translations.")
             For Each invalid In invalidTranslations
@@ -660,7 +685,10 @@ Public Class Rp16G
 
         Dim predictedTranslations As New Dictionary(Of String, String)
         ' Works on a copy, so every prediction sees the same set of keys.
-        Dim cacheSnapshot = translationCache.ToDictionary(Function(kv) kv.Key, Function(kv) kv.Value)
+        Dim cacheSnapshot As Dictionary(Of String, String)
+        SyncLock translationCache
+            cacheSnapshot = translationCache.ToDictionary(Function(kv) kv.Key, Function(kv) kv.Value)
+        End SyncLock
         For Each obj In objectNames
             If Not cacheSnapshot.ContainsKey(obj) Then
                 ' Picks the cached key nearest to obj by edit distance, and returns that key's
