@@ -10,7 +10,7 @@ Public Class RoomVisualizer
 
     Private RoomDimensions As Dictionary(Of String, Double)
     Private FurnitureCatalog As List(Of String)
-    Private roomSettings As New Kq5m8A3W.Gi25Bew.n2CKi.y2NGi
+    Private roomSettings As New Kq5m8A3W.Gi25Bew.n2CKi.RoomSettings
 
     Public Sub New()
         ' CalculateArea reads "Width" and "Length" by exact, case-sensitive key. The defaults give
@@ -23,7 +23,7 @@ Public Class RoomVisualizer
         FurnitureCatalog = New List(Of String) From {"Chair", "Table", "Sofa", "Bed", "Bookshelf"}
         ' ToggleGrid reads and writes "ShowGrid" by key, so this key must be present or the
         ' indexer throws KeyNotFoundException. ResetRoom rebuilds the same three flags.
-        roomSettings.I = New Dictionary(Of String, Boolean) From {
+        roomSettings.Flags = New Dictionary(Of String, Boolean) From {
             {"EnableAR", True},
             {"ShowGrid", False},
             {"SnapToGrid", True}
@@ -63,9 +63,9 @@ Public Class RoomVisualizer
     ' Method 3: Toggle grid visibility in the room visualization
     Public Sub ToggleGrid()
         ' Toggle the grid visibility
-        roomSettings.I("ShowGrid") = Not roomSettings.I("ShowGrid")
+        roomSettings.Flags("ShowGrid") = Not roomSettings.Flags("ShowGrid")
 
-        Console.WriteLine($"Grid visibility toggled to {roomSettings.I("ShowGrid")}.")
+        Console.WriteLine($"Grid visibility toggled to {roomSettings.Flags("ShowGrid")}.")
     End Sub
 
     ' Method 4: Save the room configuration to a file
@@ -140,7 +140,7 @@ Public Class RoomVisualizer
         FurnitureCatalog.AddRange(New List(Of String) From {"Chair", "Table", "Sofa", "Bed", "Bookshelf"})
 
         ' Reset room feature settings
-        roomSettings.I = New Dictionary(Of String, Boolean) From {
+        roomSettings.Flags = New Dictionary(Of String, Boolean) From {
             {"EnableAR", True},
             {"ShowGrid", False},
             {"SnapToGrid", True}
@@ -189,17 +189,17 @@ Public Class RoomVisualizer
             Get
                 ' Z is read from and written to zStore instead of a backing field, unlike the
                 ' auto-properties X and Y.
-                Return zStore.L
+                Return zStore.Value
             End Get
             Set(value As Double)
-                zStore.L = value
+                zStore.Value = value
             End Set
         End Property
         ''' <summary>
         ''' Field initializers run before the constructor body, so zStore already exists when the
         ''' constructor assigns Z.
         ''' </summary>
-        Private zStore As New Kq5m8A3W.Gi25Bew.n2CKi.g9T3F
+        Private zStore As New Kq5m8A3W.Gi25Bew.n2CKi.CoordinateHolder
         Public Sub New(x As Double, y As Double, z As Double)
             Me.X = x
             Me.Y = y
