@@ -17,21 +17,21 @@ Public Class CrimeSceneInvestigator
     Private evidenceLocations As New List(Of Point3D)()
 
     ' Store the main record for this analysis instance
-    Private record As New p9R1Hb()
+    Private record As New CaseRecord()
 
     ' Constructor to initialize the CrimeSceneInvestigator instance
     Public Sub New()
         ' The collections are created here so that report and list methods never meet Nothing.
-        record.L = "Unknown"
-        record.g = New Dictionary(Of String, String)()
-        record.r = New List(Of DateTime)()
-        record.p = New Dictionary(Of String, String)()
-        record.I = 0
+        record.VictimDetails = "Unknown"
+        record.Suspects = New Dictionary(Of String, String)()
+        record.EventTimestamps = New List(Of DateTime)()
+        record.AnalysisResults = New Dictionary(Of String, String)()
+        record.ReconstructionErrors = 0
     End Sub
 
     ' Reset reconstruction errors to zero
     Public Sub ResetReconstructionErrors()
-        record.I = 0
+        record.ReconstructionErrors = 0
         Console.WriteLine("Reconstruction errors reset.")
     End Sub
 
@@ -40,7 +40,7 @@ Public Class CrimeSceneInvestigator
     Public Sub SaveAnalysisResults(filePath As String)
         ' An existing file at this path is overwritten.
         Using writer As New StreamWriter(filePath)
-            For Each kvp In record.p
+            For Each kvp In record.AnalysisResults
                 writer.WriteLine($"{kvp.Key}: {kvp.Value}")
             Next
         End Using
@@ -50,7 +50,7 @@ Public Class CrimeSceneInvestigator
     ' List all suspects with their details
     Public Sub ListSuspects()
 
-        For Each kvp In record.g
+        For Each kvp In record.Suspects
             Console.WriteLine($"Suspect: {kvp.Key}, Details: {kvp.Value}")
         Next
     End Sub
@@ -58,15 +58,15 @@ Public Class CrimeSceneInvestigator
     ' Update victim details with a new clue
     Public Sub UpdateVictimDetails(newClue As String)
 
-        record.L = newClue
-        Console.WriteLine($"Victim details updated: {record.L}")
+        record.VictimDetails = newClue
+        Console.WriteLine($"Victim details updated: {record.VictimDetails}")
 
     End Sub
 
     ' Add a suspect with their details
     Public Sub AddSuspect(name As String, details As String)
 
-        record.g(name) = details
+        record.Suspects(name) = details
 
     End Sub
 
@@ -75,14 +75,14 @@ Public Class CrimeSceneInvestigator
 
         collectedEvidence.Add(evidence)
         evidenceLocations.Add(location)
-        record.p(evidence) = ClassifyEvidence(evidence)
+        record.AnalysisResults(evidence) = ClassifyEvidence(evidence)
 
     End Sub
 
     ' Log the timestamp of an event
     Public Sub LogEvent(timestamp As DateTime)
 
-        record.r.Add(timestamp)
+        record.EventTimestamps.Add(timestamp)
 
     End Sub
 
@@ -160,15 +160,15 @@ Public Class CrimeSceneInvestigator
     ' Count the total number of suspects
     Public Function CountSuspects() As Integer
 
-        Return record.g.Count
+        Return record.Suspects.Count
 
     End Function
 
     ' Get the latest event timestamp
     Public Function GetLatestEventTimestamp() As DateTime
 
-        If record.r.Count > 0 Then
-            Return record.r.Max()
+        If record.EventTimestamps.Count > 0 Then
+            Return record.EventTimestamps.Max()
         Else
             Throw New InvalidOperationException("No timestamps logged.")
         End If
@@ -188,10 +188,10 @@ Public Class CrimeSceneInvestigator
         Dim report As New StringBuilder()
         report.AppendLine("Crime Scene Summary Report")
         report.AppendLine("--------------------------------")
-        report.AppendLine($"Victim Details: {record.L}")
+        report.AppendLine($"Victim Details: {record.VictimDetails}")
         report.AppendLine($"Number of Suspects: {CountSuspects()}")
         report.AppendLine($"Total Evidence Items: {collectedEvidence.Count}")
-        report.AppendLine($"Reconstruction Errors: {record.I}")
+        report.AppendLine($"Reconstruction Errors: {record.ReconstructionErrors}")
         ' This throws when no timestamps are logged, so the report cannot be built until at least
         ' one exists.
         report.AppendLine($"Latest Event Timestamp: {GetLatestEventTimestamp()}")
