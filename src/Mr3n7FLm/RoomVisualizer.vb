@@ -30,7 +30,7 @@ Public Class RoomVisualizer
         }
     End Sub
 
-    ' Method 1: Place a furniture item at a specified location
+    ' Place a furniture item at a specified location
     Public Sub PlaceFurniture(itemName As String, x As Double, y As Double, z As Double)
         ' Nothing is stored and the coordinates are not checked against the room. The catalog
         ' lookup is case-sensitive, so "chair" is reported as not found.
@@ -45,7 +45,7 @@ Public Class RoomVisualizer
         End If
     End Sub
 
-    ' Method 2: Adjust lighting intensity based on predefined scenarios
+    ' Adjust lighting intensity based on predefined scenarios
     Public Sub AdjustLighting(intensity As Double)
         ' Both ends of the range are accepted; only values below 0 or above 1 are rejected. The
         ' intensity is not stored in either case.
@@ -60,7 +60,7 @@ Public Class RoomVisualizer
         End If
     End Sub
 
-    ' Method 3: Toggle grid visibility in the room visualization
+    ' Toggle grid visibility in the room visualization
     Public Sub ToggleGrid()
         ' Toggle the grid visibility
         roomSettings.Flags("ShowGrid") = Not roomSettings.Flags("ShowGrid")
@@ -68,7 +68,7 @@ Public Class RoomVisualizer
         Console.WriteLine($"Grid visibility toggled to {roomSettings.Flags("ShowGrid")}.")
     End Sub
 
-    ' Method 4: Save the room configuration to a file
+    ' Save the room configuration to a file
     Public Sub SaveConfiguration(filePath As String)
         Console.WriteLine($"Saving room configuration to {filePath}...")
 
@@ -98,7 +98,7 @@ Public Class RoomVisualizer
         End Try
     End Sub
 
-    ' Method 5: Load a room configuration from a file
+    ' Load a room configuration from a file
     Public Sub LoadConfiguration(filePath As String)
         Console.WriteLine($"Loading room configuration from {filePath}...")
 
@@ -121,7 +121,7 @@ Public Class RoomVisualizer
         End Try
     End Sub
 
-    ' Method 6: Reset the room to default settings
+    ' Reset the room to default settings
     Public Sub ResetRoom()
         ' Simulate resetting the room to default settings
         Console.WriteLine("Resetting room to default settings...")
@@ -149,7 +149,7 @@ Public Class RoomVisualizer
         Console.WriteLine("Room reset successfully.")
     End Sub
 
-    ' Method 7: Calculate the total area of the room
+    ' Calculate the total area of the room
     Public Function CalculateArea() As Double
         ' Only Width and Length are used here; Height does not affect the area.
         Dim area As Double
@@ -160,7 +160,7 @@ Public Class RoomVisualizer
         Return area
     End Function
 
-    ' Method 8: Count the total number of furniture items in the catalog
+    ' Count the total number of furniture items in the catalog
     Public Function CountFurniture() As Integer
         Dim itemCount As Integer
 
@@ -170,7 +170,7 @@ Public Class RoomVisualizer
         Return itemCount
     End Function
 
-    ' Method 9: Check if a particular furniture item exists in the catalog
+    ' Check if a particular furniture item exists in the catalog
     Public Function IsInCatalog(itemName As String) As Boolean
         ' This is the same case-sensitive lookup that PlaceFurniture uses.
         Dim exists As Boolean
@@ -181,7 +181,7 @@ Public Class RoomVisualizer
         Return exists
     End Function
 
-    ' Method 10: Calculate the distance between two points in 3D space
+    ' Calculate the distance between two points in 3D space
     Public Class Point3D
         Public Property X As Double
         Public Property Y As Double
@@ -218,7 +218,7 @@ Public Class RoomVisualizer
         Return distance
     End Function
 
-    ' Method 11: Export a 2D or 3D image of the room visualization
+    ' Export a 2D or 3D image of the room visualization
     Public Function ExportImage(imagePath As String) As Boolean
         Console.WriteLine($"Exporting room image to {imagePath}...")
 
@@ -241,7 +241,7 @@ Public Class RoomVisualizer
         End Try
     End Function
 
-    ' Method 12: Check for collisions between furniture items
+    ' Check for collisions between furniture items
     Public Function CheckCollision(item1Pos As Point3D, item2Pos As Point3D, radius As Double) As Boolean
         Dim distance As Double
         Dim collisionDetected As Boolean
@@ -253,7 +253,7 @@ Public Class RoomVisualizer
         Return collisionDetected
     End Function
 
-    ' Method 13: Optimize furniture placement to minimize collisions
+    ' Optimize furniture placement to minimize collisions
     Public Function OptimizePlacement(itemName As String, radius As Double) As Point3D
         ' Simulate optimizing furniture placement to minimize collisions
         Console.WriteLine($"Optimizing placement for {itemName}...")
@@ -274,7 +274,7 @@ Public Class RoomVisualizer
         Return currentPos
     End Function
 
-    ' Method 14: Create a heatmap visualization of room activity or traffic
+    ' Create a heatmap visualization of room activity or traffic
     Public Function CreateHeatmap(activityData As Dictionary(Of String, Integer)) As Bitmap
         ' Simulate creating a heatmap visualization of room activity or traffic
         Dim heatmap As Bitmap = New Bitmap(800, 600)
@@ -302,7 +302,7 @@ Public Class RoomVisualizer
         Return TryCast(heatmap, Bitmap)
     End Function
 
-    ' Method 15: Apply realistic lighting effects to rooms or furniture
+    ' Apply realistic lighting effects to rooms or furniture
     Public Sub ApplyLighting(lightSourcesData As List(Of Tuple(Of Double, Double, Double)))
         ' Simulate applying realistic lighting effects to rooms or furniture
         Const LIGHT_INTENSITY_MULTIPLIER As Double = 0.1 ' Constant for intensity multiplier
@@ -316,7 +316,7 @@ Public Class RoomVisualizer
         Next
     End Sub
 
-    ' Method 16: Predict future furniture placement based on current arrangement
+    ' Predict future furniture placement based on current arrangement
     Public Function PredictPlacement(itemName As String, lightSourcesData As List(Of Tuple(Of Double, Double, Double))) As Tuple(Of Double, Double, Double)
         ' Simulate predicting future furniture placement based on current arrangement
         Dim random = New Random()
@@ -331,7 +331,7 @@ Public Class RoomVisualizer
         Return Tuple.Create(predictedX, predictedY, predictedZ)
     End Function
 
-    ' Method 17: Generate dynamic shadows for furniture items
+    ' Generate dynamic shadows for furniture items
     Public Sub GenerateShadows(furniture As Dictionary(Of String, Tuple(Of Double, Double, Double)), lightSource As Tuple(Of Double, Double, Double))
         ' Simulate generating dynamic shadows for furniture items
         For Each kvp In furniture
@@ -345,7 +345,7 @@ Public Class RoomVisualizer
         Next
     End Sub
 
-    ' Method 18: Reduce energy consumption by optimizing room temperature
+    ' Reduce energy consumption by optimizing room temperature
     Public Function OptimizeTemperature(roomDimensions As Tuple(Of Double, Double, Double), occupancy As Integer) As Double
         ' Simulate reducing energy consumption by optimizing room temperature
         Dim baseTemperature = 22.0 ' Assuming base comfort temperature
@@ -358,7 +358,7 @@ Public Class RoomVisualizer
         Return optimalTemperature
     End Function
 
-    ' Method 19: Simulate and apply realistic textures to furniture items
+    ' Simulate and apply realistic textures to furniture items
     Public Sub ApplyTexture(furnitureName As String, textureFilePath As String)
         ' Simulate applying realistic textures to furniture items
         If File.Exists(textureFilePath) Then
@@ -376,7 +376,7 @@ Public Class RoomVisualizer
         End If
     End Sub
 
-    ' Method 20: Check for edge collisions in room design
+    ' Check for edge collisions in room design
     Public Function CheckEdgeCollision(furnitureDimensions As Tuple(Of Double, Double, Double), roomDimensions As Tuple(Of Double, Double, Double)) As Boolean
         ' Simulate checking for edge collisions in room design
         Dim isEdgeCollision = False
@@ -392,7 +392,7 @@ Public Class RoomVisualizer
         Return isEdgeCollision
     End Function
 
-    ' Method 21: Animate furniture movement within the room
+    ' Animate furniture movement within the room
     Public Sub AnimateMovement(furnitureName As String, startPos As Tuple(Of Double, Double, Double), endPos As Tuple(Of Double, Double, Double), duration As Double)
         Dim totalFrames As Integer
 
@@ -419,7 +419,7 @@ Public Class RoomVisualizer
         Next
     End Sub
 
-    ' Method 22: Generate a blueprint of the room for precise measurements
+    ' Generate a blueprint of the room for precise measurements
     Public Function GenerateBlueprint(roomDimensions As Tuple(Of Double, Double, Double), scale As Double) As String
         Dim blueprintInfo As StringBuilder
         Dim blueprint As String
@@ -437,7 +437,7 @@ Public Class RoomVisualizer
         Return TryCast(blueprint, String)
     End Function
 
-    ' Method 23: Simulate sound levels in the room based on furniture placement
+    ' Simulate sound levels in the room based on furniture placement
     Public Sub SimulateSoundLevels(furnitureSoundLevels As Dictionary(Of String, Double), soundSourcePos As Tuple(Of Double, Double, Double))
         ' Simulate sound levels in the room based on furniture placement
         Dim sourceSoundLevel = furnitureSoundLevels.Values.Sum()
@@ -449,7 +449,7 @@ Public Class RoomVisualizer
         Console.WriteLine($"Simulated sound level at source ({soundSourcePos.Item1}, {soundSourcePos.Item2}, {soundSourcePos.Item3}): {adjustedSoundLevel} dB")
     End Sub
 
-    ' Method 24: Calculate and apply energy efficiency settings for rooms
+    ' Calculate and apply energy efficiency settings for rooms
     Public Function CalculateEnergyEfficiency(lightingIntensity As Double, temperature As Double, occupancyLevel As Double) As Double
         ' Simulate calculating and applying energy efficiency settings for rooms
         Dim efficiencyScore = lightingIntensity * 0.7 - (temperature * 0.1) - (occupancyLevel * 0.05)
@@ -457,7 +457,7 @@ Public Class RoomVisualizer
         Return efficiencyScore
     End Function
 
-    ' Method 25: Apply gradient color transitions for room walls
+    ' Apply gradient color transitions for room walls
     Public Sub ApplyGradient(wallControl As Control, startColor As Color, endColor As Color, gradientAngle As Single)
         ' Simulate applying gradient color transitions for room walls
         Dim gradientBitmap As Image = New Bitmap(wallControl.Width, wallControl.Height)
