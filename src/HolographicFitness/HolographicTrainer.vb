@@ -1,5 +1,4 @@
 Imports System.Threading
-Imports System.IO
 Imports System.Security.Cryptography
 
 Namespace HolographicFitness
@@ -159,14 +158,12 @@ Public Class HolographicTrainer
 
     Public Function EstimateTimeRemaining() As TimeSpan
         ' Calculate the estimated time remaining for the session
-        Dim remaining = GetRemainingTime()
-        Return remaining
+        Return GetRemainingTime()
     End Function
 
     Public Function IsTrainerActive() As Boolean
         ' Check if the trainer is active
-        Dim active = state.IsActive
-        Return active
+        Return state.IsActive
     End Function
 
     Public Function GetWorkoutPlan() As String
@@ -175,14 +172,12 @@ Public Class HolographicTrainer
         For Each entry In state.WorkoutPlan
             plan &= $"{entry.Key}: {entry.Value} seconds" & Environment.NewLine
         Next
-        Dim result As Object = plan
-        Return result
+        Return plan
     End Function
 
     Public Function ExportSessionData() As String
         ' Export workout session data as text
-        Dim result As Object = $"Session Duration: {state.SessionDuration.TotalMinutes:F2} minutes"
-        Return result
+        Return $"Session Duration: {state.SessionDuration.TotalMinutes:F2} minutes"
     End Function
 
     Public Function AdjustIntensity(performance As Double) As Dictionary(Of String, Integer)
@@ -200,19 +195,17 @@ Public Class HolographicTrainer
             adjustedPlan.Add(entry.Key, CInt(entry.Value * factor))
         Next
         Console.WriteLine($"Workout intensity adjusted by factor: {factor:F2}")
-        Dim result As Object = adjustedPlan
-        Return result
+        Return adjustedPlan
     End Function
 
     Public Sub HandleCommand(command As String)
         ' Handle user commands for trainer interaction
-        Dim commands As Object = New Dictionary(Of String, Action) From {
+        Dim actions = New Dictionary(Of String, Action) From {
             {"start", AddressOf StartWorkoutSession},
             {"pause", Sub() Console.WriteLine("Workout paused.")},
             {"resume", Sub() Console.WriteLine("Workout resumed.")},
             {"stop", AddressOf EmergencyStop}
         }
-        Dim actions = TryCast(commands, Dictionary(Of String, Action))
         If actions.ContainsKey(command.ToLower()) Then
             actions(command.ToLower()).Invoke()
         Else
@@ -294,20 +287,19 @@ Public Class HolographicTrainer
         ' Formula for calculating energy expenditure (simplified for demonstration)
         Dim energy As Double = (metValue * weight * minutes) / 60
         Console.WriteLine($"Energy Expenditure: {energy:F2} kcal")
-        Dim result As Object = energy
-        Return result
+        Return energy
     End Function
 
     Public Sub AdjustEnvironment(workoutType As String)
         ' Adjust holographic trainer environment settings based on workout type
-        Dim settings As Object = New Dictionary(Of String, Tuple(Of String, Integer)) From {
+        Dim settings = New Dictionary(Of String, Tuple(Of String, Integer)) From {
             {"Yoga", Tuple.Create("Warm Lighting", 22)},
             {"HIIT", Tuple.Create("Bright Lighting", 18)},
             {"Stretching", Tuple.Create("Dim Lighting", 24)}
         }
-        If TryCast(settings, Dictionary(Of String, Tuple(Of String, Integer))).ContainsKey(workoutType) Then
-            Dim setting As Object = TryCast(settings, Dictionary(Of String, Tuple(Of String, Integer)))(workoutType)
-            Console.WriteLine($"Adjusting environment for {workoutType}: {TryCast(setting, Tuple(Of String, Integer)).Item1}, Temperature: {DirectCast(setting, Tuple(Of String, Integer)).Item2}°C")
+        If settings.ContainsKey(workoutType) Then
+            Dim setting = settings(workoutType)
+            Console.WriteLine($"Adjusting environment for {workoutType}: {setting.Item1}, Temperature: {setting.Item2}°C")
         Else
             Console.WriteLine("Default environment settings applied.")
         End If
@@ -315,32 +307,30 @@ Public Class HolographicTrainer
 
     ' Analyze workout trends and key metrics over time
     Public Function AnalyzeTrends(workouts As List(Of Dictionary(Of String, Integer))) As Dictionary(Of String, Double)
-        Dim totals As Object = New Dictionary(Of String, Double)()
+        Dim totals = New Dictionary(Of String, Double)()
         For Each workout In workouts
             For Each entry In workout
-                If Not TryCast(totals, Dictionary(Of String, Double)).ContainsKey(entry.Key) Then
-                    TryCast(totals, Dictionary(Of String, Double)).Add(entry.Key, 0)
+                If Not totals.ContainsKey(entry.Key) Then
+                    totals.Add(entry.Key, 0)
                 End If
-                TryCast(totals, Dictionary(Of String, Double))(entry.Key) += entry.Value
+                totals(entry.Key) += entry.Value
             Next
         Next
         ' Calculate averages
-        For Each key In TryCast(totals, Dictionary(Of String, Double)).Keys.ToList()
-            TryCast(totals, Dictionary(Of String, Double))(key) /= workouts.Count
+        For Each key In totals.Keys.ToList()
+            totals(key) /= workouts.Count
         Next
         Console.WriteLine("Workout trends analyzed successfully.")
-        Dim result As Object = totals
-        Return result
+        Return totals
     End Function
 
     Public Sub HandleGesture(gesture As String)
         ' Gesture recognition for controlling the trainer
-        Dim gestures As Object = New Dictionary(Of String, Action)()
-        TryCast(gestures, Dictionary(Of String, Action)).Add("swipe-left", Sub() Console.WriteLine("Navigating to previous screen."))
-        TryCast(gestures, Dictionary(Of String, Action)).Add("swipe-right", Sub() Console.WriteLine("Navigating to next screen."))
-        TryCast(gestures, Dictionary(Of String, Action)).Add("tap", Sub() Console.WriteLine("Opening selected option."))
-        TryCast(gestures, Dictionary(Of String, Action)).Add("pinch", Sub() Console.WriteLine("Zooming out."))
-        Dim actions = TryCast(gestures, Dictionary(Of String, Action))
+        Dim actions = New Dictionary(Of String, Action)()
+        actions.Add("swipe-left", Sub() Console.WriteLine("Navigating to previous screen."))
+        actions.Add("swipe-right", Sub() Console.WriteLine("Navigating to next screen."))
+        actions.Add("tap", Sub() Console.WriteLine("Opening selected option."))
+        actions.Add("pinch", Sub() Console.WriteLine("Zooming out."))
         If actions.ContainsKey(gesture.ToLower()) Then
             actions(gesture.ToLower()).Invoke()
         Else
@@ -359,50 +349,37 @@ Public Class HolographicTrainer
             report &= " - Biometrics within normal range."
         End If
         Console.WriteLine(report)
-        Dim result As Object = report
-        Return result
+        Return report
     End Function
 
     ' Decrypt workout session data
     Friend Shared Function DecryptData(data As Byte()) As Byte()
-        Dim decrypted As Object
         Dim keyBytes = KeyHex.Select(Function(hex) Convert.ToByte(hex, 16)).ToArray()
-        Dim buffer As Array = Nothing
-        Dim aesAlgorithm As Object = Nothing
-        Dim memoryStream As Object = Nothing
-        Dim cryptoStream As Object = Nothing
+        Dim aesAlgorithm As Aes = Nothing
         Try
             aesAlgorithm = Aes.Create()
-            If TryCast(aesAlgorithm, Aes) IsNot Nothing Then
-                TryCast(aesAlgorithm, Aes).Key = keyBytes
-                TryCast(aesAlgorithm, Aes).IV = keyBytes
+            If aesAlgorithm IsNot Nothing Then
+                aesAlgorithm.Key = keyBytes
+                aesAlgorithm.IV = keyBytes
 
-                Using decryptor = TryCast(aesAlgorithm, Aes).CreateDecryptor()
-                    decrypted = decryptor.TransformFinalBlock(data, 0, data.Length)
-                    Return TryCast(decrypted, Byte())
+                Using decryptor = aesAlgorithm.CreateDecryptor()
+                    Return decryptor.TransformFinalBlock(data, 0, data.Length)
                 End Using
             End If
         Finally
-            If TryCast(aesAlgorithm, Aes) IsNot Nothing Then
-                TryCast(aesAlgorithm, Aes).Dispose()
-            End If
-            If TypeOf memoryStream Is MemoryStream Then
-                TryCast(memoryStream, MemoryStream).Dispose()
-            End If
-            If cryptoStream IsNot Nothing Then
-                cryptoStream.Dispose()
+            If aesAlgorithm IsNot Nothing Then
+                aesAlgorithm.Dispose()
             End If
         End Try
 
-        decrypted = CType(buffer, Byte())
-        Return TryCast(decrypted, Byte())
+        Return Nothing
     End Function
 
     ' Generate music playlists based on user mood and tempo
     Public Function GeneratePlaylist(mood As String, tempo As Integer) As List(Of String)
-        Dim matches As Object = New List(Of String)()
+        Dim matches = New List(Of String)()
         ' Predefined playlists with associated metadata
-        Dim playlists As Object = New Dictionary(Of String, Tuple(Of Integer, String)) From {
+        Dim playlists = New Dictionary(Of String, Tuple(Of Integer, String)) From {
             {"Energetic Beats", Tuple.Create(140, "Upbeat")},
             {"Chill Vibes", Tuple.Create(85, "Relaxed")},
             {"Motivational Anthems", Tuple.Create(120, "Inspiring")},
@@ -410,29 +387,28 @@ Public Class HolographicTrainer
         }
 
         ' Match playlists by tempo and mood
-        For Each playlist In TryCast(playlists, Dictionary(Of String, Tuple(Of Integer, String)))
+        For Each playlist In playlists
             If Math.Abs(playlist.Value.Item1 - tempo) <= 20 AndAlso playlist.Value.Item2.ToLower() = mood.ToLower() Then
-                TryCast(matches, List(Of String)).Add(playlist.Key)
+                matches.Add(playlist.Key)
             End If
         Next
 
-        Console.WriteLine($"Generated {TryCast(matches, List(Of String)).Count} tracks matching mood '{mood}' and tempo {tempo} BPM.")
-        Dim result As Object = matches
-        Return result
+        Console.WriteLine($"Generated {matches.Count} tracks matching mood '{mood}' and tempo {tempo} BPM.")
+        Return matches
     End Function
 
     ' Form correction and posture analysis from motion tracking data
     Public Sub AnalyzePosture(measurements As Dictionary(Of String, Double))
         ' Simulate analysis from motion tracking sensors (placeholder logic)
-        Dim corrections As Object = New List(Of String)()
+        Dim corrections = New List(Of String)()
         ' Example form correction logic based on joint angles or movement patterns
-        If measurements("SpineAngle") < 80 Then CType(corrections, List(Of String)).Add("Straighten your back.")
-        If measurements("KneeAngle") > 120 Then CType(corrections, List(Of String)).Add("Bend your knees slightly.")
-        If measurements("ShoulderWidth") < 0.8 Then CType(corrections, List(Of String)).Add("Widen your stance.")
+        If measurements("SpineAngle") < 80 Then corrections.Add("Straighten your back.")
+        If measurements("KneeAngle") > 120 Then corrections.Add("Bend your knees slightly.")
+        If measurements("ShoulderWidth") < 0.8 Then corrections.Add("Widen your stance.")
 
-        If CType(corrections, List(Of String)).Count > 0 Then
+        If corrections.Count > 0 Then
             Console.WriteLine("Posture Corrections:")
-            For Each correction In CType(corrections, List(Of String))
+            For Each correction In corrections
                 Console.WriteLine($"- {correction}")
             Next
         Else
@@ -457,8 +433,7 @@ Public Class HolographicTrainer
         End Select
         Dim recoveryTime = TimeSpan.FromMinutes(intensityMinutes * recoveryRate)
         Console.WriteLine($"Estimated Recovery Time: {recoveryTime.TotalMinutes:F2} minutes")
-        Dim result As Object = recoveryTime
-        Return result
+        Return recoveryTime
     End Function
 
     Public Sub CheckHydration(duration As TimeSpan, perspiration As Double)
@@ -482,7 +457,7 @@ Public Class HolographicTrainer
     Public Function AnalyzeSleepImpact(sleepHours As Double, restQuality As Double) As String
         ' Simulating sleep impact analysis
         Dim score = sleepHours * 10 + restQuality * 0.75 ' Arbitrary metric for sleep impact score
-        Dim impact As Object
+        Dim impact As String
 
         If score >= 80 Then
             impact = "Optimal Performance"
@@ -492,28 +467,27 @@ Public Class HolographicTrainer
             impact = "Suboptimal Performance"
         End If
 
-        Console.WriteLine($"Sleep Impact Analysis: Score {score:F2}, Impact: {DirectCast(impact, String)}")
-        Dim result As Object = impact
-        Return result
+        Console.WriteLine($"Sleep Impact Analysis: Score {score:F2}, Impact: {impact}")
+        Return impact
     End Function
 
     ' Display achievement milestones and rewards based on user progress
     Public Sub DisplayAchievements(completedSessions As Integer)
-        Dim milestones As Object = New Dictionary(Of Integer, String) From {
+        Dim milestones = New Dictionary(Of Integer, String) From {
             {5, "Bronze Badge"},
             {10, "Silver Badge"},
             {15, "Gold Badge"}
         }
-        Dim rewards As Object = New List(Of String)()
+        Dim rewards = New List(Of String)()
         ' Check milestones and unlock rewards
         For Each milestone In milestones
             If completedSessions >= milestone.Key Then
-                TryCast(rewards, List(Of String)).Add(milestone.Value)
+                rewards.Add(milestone.Value)
             End If
         Next
-        If TryCast(rewards, List(Of String)).Count > 0 Then
+        If rewards.Count > 0 Then
             Console.WriteLine("Congratulations! You've unlocked the following rewards:")
-            For Each reward In TryCast(rewards, List(Of String))
+            For Each reward In rewards
                 Console.WriteLine($"- {reward}")
             Next
         Else
@@ -532,18 +506,18 @@ Public Class HolographicTrainer
 
     ' Analyze post-session feedback sentiment
     Public Sub AnalyzeFeedback(feedback As String)
-        Dim positiveWords As Object = New List(Of String)() From {"great", "good", "improved", "strong"}
-        Dim negativeWords As Object = New List(Of String)() From {"tired", "weak", "struggling", "difficult"}
+        Dim positiveWords = New List(Of String)() From {"great", "good", "improved", "strong"}
+        Dim negativeWords = New List(Of String)() From {"tired", "weak", "struggling", "difficult"}
         Dim sentimentScore = 0
-        Dim words As Object = feedback.Split(" "c)
-        For Each word In CType(words, String())
-            If TryCast(positiveWords, List(Of String)).Contains(CStr(word).ToLower()) Then
+        Dim words = feedback.Split(" "c)
+        For Each word In words
+            If positiveWords.Contains(word.ToLower()) Then
                 sentimentScore += 1
-            ElseIf TryCast(negativeWords, List(Of String)).Contains(CStr(word).ToLower()) Then
+            ElseIf negativeWords.Contains(word.ToLower()) Then
                 sentimentScore -= 1
             End If
         Next
-        Dim sentiment As Object
+        Dim sentiment As String
         If sentimentScore > 0 Then
             sentiment = "Positive Feedback Detected!"
         ElseIf sentimentScore < 0 Then
@@ -551,32 +525,31 @@ Public Class HolographicTrainer
         Else
             sentiment = "Neutral Feedback Detected."
         End If
-        Console.WriteLine($"Sentiment Analysis: {CStr(sentiment)}")
+        Console.WriteLine($"Sentiment Analysis: {sentiment}")
     End Sub
 
     ' Calculate muscle group fatigue distribution for targeted recovery advice
     Public Function CalculateMuscleFatigue(exercises As List(Of String)) As Dictionary(Of String, Integer)
-        Dim fatigue As Object = New Dictionary(Of String, Integer) From {
+        Dim fatigue = New Dictionary(Of String, Integer) From {
             {"Chest", 0},
             {"Legs", 0},
             {"Core", 0},
             {"Arms", 0}
         }
         For Each exercise In exercises
-            Select Case CStr(exercise).ToLower()
+            Select Case exercise.ToLower()
                 Case "push-ups", "bench press"
-                    CType(fatigue, Dictionary(Of String, Integer))("Chest") += 1
+                    fatigue("Chest") += 1
                 Case "squats", "lunges"
-                    TryCast(fatigue, Dictionary(Of String, Integer))("Legs") += 1
+                    fatigue("Legs") += 1
                 Case "plank", "sit-ups"
-                    TryCast(fatigue, Dictionary(Of String, Integer))("Core") += 1
+                    fatigue("Core") += 1
                 Case "bicep curls", "tricep dips"
-                    TryCast(fatigue, Dictionary(Of String, Integer))("Arms") += 1
+                    fatigue("Arms") += 1
             End Select
         Next
         Console.WriteLine("Muscle Group Fatigue Distribution Calculated.")
-        Dim result As Object = fatigue
-        Return TryCast(result, Dictionary(Of String, Integer))
+        Return fatigue
     End Function
 
     ' Guide the user through a structured breathing exercise session
