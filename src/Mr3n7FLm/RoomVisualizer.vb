@@ -88,13 +88,13 @@ Public Class RoomVisualizer
                 ' Write furniture catalog
                 writer.WriteLine("Furniture Catalog:")
                 For Each item In FurnitureCatalog
-                    writer.WriteLine(TryCast(item, String))
+                    writer.WriteLine(item)
                 Next
             End Using
 
             Console.WriteLine("Room configuration saved successfully.")
         Catch ex As Exception
-            Console.WriteLine($"Error saving configuration: {TryCast(ex, Exception).Message}")
+            Console.WriteLine($"Error saving configuration: {ex.Message}")
         End Try
     End Sub
 
@@ -104,20 +104,18 @@ Public Class RoomVisualizer
 
         ' Simulate loading room configuration from a file
         Try
-            Using reader As TextReader = New StreamReader(filePath)
-                ' EndOfStream exists only on StreamReader. The cast succeeds because the reader
-                ' was created as a StreamReader just above.
-                While Not TryCast(reader, StreamReader).EndOfStream
+            Using reader As New StreamReader(filePath)
+                While Not reader.EndOfStream
                     Dim line = reader.ReadLine()
                     ' Lines are only echoed to the console. RoomDimensions, FurnitureCatalog and
                     ' roomSettings are left unchanged by loading.
-                    Console.WriteLine(TryCast(line, String))
+                    Console.WriteLine(line)
                 End While
             End Using
 
             Console.WriteLine("Room configuration loaded successfully.")
         Catch ex As Exception
-            Console.WriteLine($"Error loading configuration: {TryCast(ex, Exception).Message}")
+            Console.WriteLine($"Error loading configuration: {ex.Message}")
         End Try
     End Sub
 
@@ -224,19 +222,19 @@ Public Class RoomVisualizer
 
         ' Simulate exporting an image of the room visualization
         Try
-            Using room As Image = New Bitmap(800, 600) ' Simulate a 2D image
-                Using g As Graphics = Graphics.FromImage(TryCast(room, Bitmap)), titleFont As New Font("Arial", 16)
+            Using room As New Bitmap(800, 600) ' Simulate a 2D image
+                Using g As Graphics = Graphics.FromImage(room), titleFont As New Font("Arial", 16)
                     g.Clear(Color.White)
                     g.DrawString("NORVANIX Room Visualization", titleFont, Brushes.Black, New PointF(10, 10))
                 End Using
-                TryCast(room, Bitmap).Save(imagePath)
+                room.Save(imagePath)
             End Using
             Console.WriteLine("Room image exported successfully.")
             ' Any exception while drawing or saving is reported and turned into a False result
             ' instead of propagating.
             Return True
         Catch ex As Exception
-            Console.WriteLine($"Error exporting image: {TryCast(ex, Exception).Message}")
+            Console.WriteLine($"Error exporting image: {ex.Message}")
             Return False
         End Try
     End Function
@@ -279,7 +277,7 @@ Public Class RoomVisualizer
         ' Simulate creating a heatmap visualization of room activity or traffic
         Dim heatmap As Bitmap = New Bitmap(800, 600)
         ' The caller owns the returned Bitmap and is responsible for disposing it.
-        Using g As Graphics = Graphics.FromImage(TryCast(heatmap, Bitmap))
+        Using g As Graphics = Graphics.FromImage(heatmap)
             g.Clear(Color.Black)
 
             ' Assign colors based on activity intensity
@@ -299,7 +297,7 @@ Public Class RoomVisualizer
                 End Using
             Next
         End Using
-        Return TryCast(heatmap, Bitmap)
+        Return heatmap
     End Function
 
     ' Apply realistic lighting effects to rooms or furniture
@@ -323,9 +321,9 @@ Public Class RoomVisualizer
         ' Each coordinate draws its own random index, so X, Y and Z may come from three different
         ' light sources. The upper bound of Random.Next is exclusive, so an empty list makes
         ' Next(0, 0) return 0 and the indexer throws ArgumentOutOfRangeException.
-        Dim predictedX = lightSourcesData(random.[Next](0, lightSourcesData.Count)).Item1
-        Dim predictedY = lightSourcesData(random.[Next](0, lightSourcesData.Count)).Item2
-        Dim predictedZ = lightSourcesData(random.[Next](0, lightSourcesData.Count)).Item3
+        Dim predictedX = lightSourcesData(random.Next(0, lightSourcesData.Count)).Item1
+        Dim predictedY = lightSourcesData(random.Next(0, lightSourcesData.Count)).Item2
+        Dim predictedZ = lightSourcesData(random.Next(0, lightSourcesData.Count)).Item3
 
         Console.WriteLine($"AI predicts placing {itemName} at ({predictedX}, {predictedY}, {predictedZ})")
         Return Tuple.Create(predictedX, predictedY, predictedZ)
@@ -352,8 +350,8 @@ Public Class RoomVisualizer
         Dim occupancyFactor = occupancy * 0.5
         ' All three dimensions are multiplied, so this value is a volume. Example: 5 x 6 x 3 = 90.
         ' With occupancy 4, the result is 22 + 2 - 0.09 = 23.91.
-        Dim roomArea = roomDimensions.Item1 * roomDimensions.Item2 * roomDimensions.Item3
-        Dim optimalTemperature = baseTemperature + occupancyFactor - (roomArea / 1000)
+        Dim roomVolume = roomDimensions.Item1 * roomDimensions.Item2 * roomDimensions.Item3
+        Dim optimalTemperature = baseTemperature + occupancyFactor - (roomVolume / 1000)
         Console.WriteLine($"Optimal room temperature calculated as {optimalTemperature}°C")
         Return optimalTemperature
     End Function
@@ -368,7 +366,7 @@ Public Class RoomVisualizer
             Dim textureImage = Image.FromFile(textureFilePath)
             Using textureImage
                 ' Mock function to apply texture to furniture
-                Dim textureSize = TryCast(textureImage, Image).Size
+                Dim textureSize = textureImage.Size
                 Console.WriteLine($"Texture size: {textureSize.Width}x{textureSize.Height}")
             End Using
         Else
@@ -422,7 +420,6 @@ Public Class RoomVisualizer
     ' Generate a blueprint of the room for precise measurements
     Public Function GenerateBlueprint(roomDimensions As Tuple(Of Double, Double, Double), scale As Double) As String
         Dim blueprintInfo As StringBuilder
-        Dim blueprint As String
 
         ' Simulate generating a blueprint of the room for precise measurements
         blueprintInfo = New StringBuilder()
@@ -433,8 +430,7 @@ Public Class RoomVisualizer
         blueprintInfo.AppendLine($"Length: {roomDimensions.Item2 * scale} units")
         blueprintInfo.AppendLine($"Height: {roomDimensions.Item3 * scale} units")
         Console.WriteLine(blueprintInfo.ToString())
-        blueprint = blueprintInfo.ToString()
-        Return TryCast(blueprint, String)
+        Return blueprintInfo.ToString()
     End Function
 
     ' Simulate sound levels in the room based on furniture placement
@@ -461,16 +457,16 @@ Public Class RoomVisualizer
     Public Sub ApplyGradient(wallControl As Control, startColor As Color, endColor As Color, gradientAngle As Single)
         ' Simulate applying gradient color transitions for room walls
         Dim gradientBitmap As Image = New Bitmap(wallControl.Width, wallControl.Height)
-        Using g = Graphics.FromImage(TryCast(gradientBitmap, Bitmap))
+        Using g = Graphics.FromImage(gradientBitmap)
             Dim gradientBrush As Brush
             ' The brush rectangle equals the filled area, so the gradient spans the whole control
             ' at the given angle.
             gradientBrush = New LinearGradientBrush(New Rectangle(0, 0, wallControl.Width, wallControl.Height), startColor, endColor, gradientAngle)
             Using gradientBrush
-                g.FillRectangle(TryCast(gradientBrush, LinearGradientBrush), New Rectangle(0, 0, wallControl.Width, wallControl.Height))
+                g.FillRectangle(gradientBrush, New Rectangle(0, 0, wallControl.Width, wallControl.Height))
             End Using
         End Using
-        wallControl.BackgroundImage = TryCast(gradientBitmap, Bitmap)
+        wallControl.BackgroundImage = gradientBitmap
         ' With Stretch, the image is rescaled if the control is resized later; it is not redrawn.
         wallControl.BackgroundImageLayout = ImageLayout.Stretch
     End Sub
