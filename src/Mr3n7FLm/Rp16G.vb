@@ -269,7 +269,7 @@ Public Class Rp16G
 
         Try
             SyncLock translationCache
-                Dim serializedData As Object = JsonConvert.SerializeObject(translationCache)
+                Dim serializedData = JsonConvert.SerializeObject(translationCache)
                 File.WriteAllText(filePath, serializedData)
                 Console.WriteLine($"Translations exported to {filePath}")
             End SyncLock
@@ -286,7 +286,7 @@ Public Class Rp16G
 
         Try
             Dim data = File.ReadAllText(filePath)
-            Dim deserializedData As Object = JsonConvert.DeserializeObject(Of Dictionary(Of String, String))(data)
+            Dim deserializedData = JsonConvert.DeserializeObject(Of Dictionary(Of String, String))(data)
             SyncLock translationCache
                 For Each item In deserializedData
                     If Not translationCache.ContainsKey(item.Key) Then
