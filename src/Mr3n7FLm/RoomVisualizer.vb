@@ -292,7 +292,8 @@ Public Class RoomVisualizer
                 Using brush As New SolidBrush(fillColor)
 
                     ' Draw colored circles or rectangles to represent different activity levels
-                    Dim rectangle As New Rectangle(New Point(CInt(Hashing.StringHasher.ComputeHash(kvp.Key) Mod 800), CInt(Hashing.StringHasher.ComputeHash(kvp.Key) Mod 600)), New Size(50, 50))
+                    Dim keyHash = Hashing.StringHasher.ComputeHash(kvp.Key)
+                    Dim rectangle As New Rectangle(New Point(CInt(keyHash Mod 800), CInt(keyHash Mod 600)), New Size(50, 50))
                     g.FillRectangle(brush, rectangle)
                 End Using
             Next
